@@ -1,0 +1,15 @@
+Public Class StartTests
+    <Fact>
+    Public Sub StartLoadsSettingsAndItemList()
+        Start("loudsca2d.ini")
+        Assert.Equal(1, INISettings.glExpType)
+        Assert.Equal(104.0, INISettings.gfreqParL(2).sTHR)
+        Assert.Equal(196.0, INISettings.gfreqParR(3).sMCL)
+        With FWintern.ItemList
+            Assert.Equal(16, .ItemCount)
+            Assert.Equal("6", .Item(1, "El Left"))
+            Assert.Equal("36", .Item(15, 9))
+        End With
+        Assert.Same(Main(), FWintern.ItemList.FindForm())
+    End Sub
+End Class
