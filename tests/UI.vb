@@ -29,7 +29,7 @@ Module UI
     ''' <summary>Clicks the button and returns the window of type T that is open then, or Nothing.</summary>
     Public Function Open(Of T As Form)(ByVal Button As Button) As T
         Button.PerformClick()
-        Return Application.OpenForms.OfType(Of T)().LastOrDefault()
+        Return Application.OpenForms.OfType(Of T)().LastOrDefault(Function(f) Not f.IsDisposed)
     End Function
 
     ''' <summary>Runs Action, closing each message box that it shows, and returns their texts.</summary>
