@@ -129,7 +129,7 @@ Friend Class frmSelectPlots
 						If CBool(chPlotData.CheckState) Then
 							s = s & "[" & FWintern.ItemList.Item(i, 5 + j)
 							resp = resp & "[" & FWintern.ItemList.Item(i, "Response")
-							For k = UBound(sfitcons(0).A) + 1 To FWintern.ItemList.ItemCount - 1
+							For k = UBound(sfitcons) + 1 To FWintern.ItemList.ItemCount - 1
 								' Only repeats with the same electrode pair and pulse train key
 								' join this row's data.
 								If Val(FWintern.ItemList.Item(k, "El Left")) = El(0) And Val(FWintern.ItemList.Item(k, "El Right")) = El(1) And CStr(FWintern.ItemList.Item(k, "Pulse Train Prefix") & "_" & FWintern.ItemList.Item(k, "Parameters")) = pulsetrainspec Then
