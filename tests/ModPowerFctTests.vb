@@ -25,20 +25,6 @@ Public Class ModPowerFctTests
     End Sub
 
     <Fact>
-    Public Sub NoFitDataBeforeBlockThreeUnlessTypeTwo()
-        Start("loudsca.ini")
-        FWintern.ItemList.ItemCount = 9
-        Dim Dialog As frmModPowerFct = Nothing
-        Dim Texts As List(Of String) = Answering(Sub() Dialog = Open(Of frmModPowerFct)(Main().cmdModPowerFct))
-        Assert.Equal({"No fit data available (at least blocks '0-3' must be recorded)."}, Texts)
-        Assert.Null(Dialog)
-        Assert.Equal("", Engine.ToString())
-
-        INISettings.glExpType = ExpTypes.ltLoudVSgap
-        Assert.Equal(3, Open(Of frmModPowerFct)(Main().cmdModPowerFct).ElDataGrid.RowCount)
-    End Sub
-
-    <Fact>
     Public Sub EngineErrorIsShownAndClosesTheDialog()
         Start("loudsca.ini")
         FWintern.ItemList.Item(3, "Amp Left") = "100"

@@ -1,4 +1,4 @@
-''' <summary>The "Select Plots" dialog, opened from the main window, and Cancel of both dialogs.</summary>
+''' <summary>The "Select Plots" dialog, opened from the main window, and what both dialogs share.</summary>
 Public Class SelectPlotsTests
     Private Function OpenDialog(ByVal Example As String) As frmSelectPlots
         Start(Example)
@@ -46,12 +46,17 @@ Public Class SelectPlotsTests
     End Sub
 
     <Fact>
-    Public Sub NoFitDataBeforeBlockThree()
-        Start("loudsca.ini")
-        FWintern.ItemList.ItemCount = 9
-        Dim Dialog As frmSelectPlots = Nothing
-        Assert.Equal({"No fit data available (at least blocks '0-3' must be recorded)."}, Answering(Sub() Dialog = Open(Of frmSelectPlots)(Main().cmdSelectPlots)))
-        Assert.Null(Dialog)
+    Public Sub EitherDialogHasNoFitDataBeforeBlockThreeUnlessTypeTwo()
+        For Each Button As Button In {Main().cmdModPowerFct, Main().cmdSelectPlots}
+            Start("loudsca.ini")
+            FWintern.ItemList.ItemCount = 9
+            Assert.Equal({"No fit data available (at least blocks '0-3' must be recorded)."}, Answering(Sub() Button.PerformClick()))
+            Assert.Same(Main(), Application.OpenForms.Cast(Of Form)().Single(Function(f) Not f.IsDisposed))
+            Assert.Equal("", Engine.ToString())
+
+            INISettings.glExpType = ExpTypes.ltLoudVSgap
+            Assert.Equal(3, CType(Open(Of Form)(Button).Controls("ElDataGrid"), DataGridView).RowCount)
+        Next
     End Sub
 
     <Fact>
