@@ -4,7 +4,7 @@ Option Explicit On
 Module Events
     ''' <summary>
     ''' Sets Anz to the number of items before the first item whose Block is FilterIndex or more:
-    ''' the conditions of block 0 when FilterIndex is 1. Returns "" or an error text.
+    ''' the conditions of block 0 when FilterIndex is 1. Returns the error text, "" as nothing can fail.
     ''' </summary>
     Public Function OnFindBegin(ByVal FilterIndex As Integer, ByRef Anz As Integer) As String
         With FWintern.ItemList
