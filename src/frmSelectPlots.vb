@@ -168,11 +168,13 @@ Friend Class frmSelectPlots
 						fitB = "" & TStr(sfitcons(i).B(0)) & ";" & TStr(sfitcons(i).B(1))
 						L0s = "" & TStr(sfitcons(i).l0(0)) & ";" & TStr(sfitcons(i).l0(1))
 						M = ""
+						TTEs = ""
 						fitAmon = ""
 						fitBmon = ""
 						
 						' M lists the monaural ears to plot, 0 for left and 1 for right, in the
-						' same order as fitAmon/fitBmon taken from slots 2 and 3.
+						' same order as fitAmon/fitBmon taken from slots 2 and 3 and as their titles,
+						' which follow the two binaural titles.
 						If CBool(ElDataGrid.Item("monL", i).Value) Then
 							M = M & ";" & TStr(0)
 							TTEs = TTEs & ",'mon El Left: " & TStr(El(0)) & "'"
@@ -187,9 +189,9 @@ Friend Class frmSelectPlots
 						End If
 						If pulsetrainspec = "" Then 
 							pulsetrainspec = "_"
-							TTEs = "'bin El Left: " & TStr(El(0)) & "','bin El Right: " & TStr(El(1)) & "'"
+							TTEs = "'bin El Left: " & TStr(El(0)) & "','bin El Right: " & TStr(El(1)) & "'" & TTEs
 						Else
-							TTEs = "'bin El Left: " & TStr(El(0)) & ", " & pulsetrainspec & "','bin El Right: " & TStr(El(1)) & ", " & pulsetrainspec & "'"
+							TTEs = "'bin El Left: " & TStr(El(0)) & ", " & pulsetrainspec & "','bin El Right: " & TStr(El(1)) & ", " & pulsetrainspec & "'" & TTEs
 						End If
 						If CBool(chPlotData.CheckState) Then
 							' Left and right amplitudes go to MATLAB as a two-element cell.

@@ -27,7 +27,7 @@ Public Class SelectPlotsTests
             .Item("monL", 0).Value = True
         End With
         Dialog.cmdPlot.PerformClick()
-        Assert.Equal(">> PlotFitBin(stimPar, {'bin El Left: 3, PT_b1','bin El Right: 4, PT_b1'}, [104;96], [204;196], [1;1], [-5;-7], {[], []}, [], [;0], [;1], [;-15]);", Engine.ToString().Trim())
+        Assert.Equal(">> PlotFitBin(stimPar, {'bin El Left: 3, PT_b1','bin El Right: 4, PT_b1','mon El Left: 3'}, [104;96], [204;196], [1;1], [-5;-7], {[], []}, [], [;0], [;1], [;-15]);", Engine.ToString().Trim())
 
         Dialog.chPlotData.CheckState = CheckState.Checked
         Dialog.cmdPlot.PerformClick()
