@@ -42,13 +42,13 @@ Friend Class frmModPowerFct
 	End Sub
 	
 	''' <summary>
-	''' Writes the CheckState into every check cell. Under Option Strict Off, the later If turns a
-	''' nonzero value into True, so Checked means selected.
+	''' Writes the CheckState into the check cell of every shown row. Under Option Strict Off, the
+	''' later If turns a nonzero value into True, so Checked means selected.
 	''' </summary>
 	Private Sub chSelectAll_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chSelectAll.CheckStateChanged
         Dim i As Integer
 		For i = 0 To ElDataGrid.RowCount - 1
-            ElDataGrid.Item("SelectToFit", i).Value = chSelectAll.CheckState
+            If ElDataGrid.Rows(i).Visible Then ElDataGrid.Item("SelectToFit", i).Value = chSelectAll.CheckState
         Next i
 	End Sub
     ''' <summary>
@@ -143,7 +143,7 @@ Friend Class frmModPowerFct
 
                     Next i
                     ' Grid rows are added in item order, so row i lines up with sfitcons(i).
-                    If UBound(ElLeft) = UBound(ElRight) Then
+                    If ElLeft IsNot Nothing AndAlso UBound(ElLeft) = UBound(ElRight) Then
                         For i = 0 To UBound(ElLeft)
                             ' "_" is the key of an item with neither prefix nor parameters. It
                             ' shows blank here, and cmdShow_Click turns a blank back into "_".
@@ -210,10 +210,13 @@ Friend Class frmModPowerFct
                         Next Offset
 NextIT:
                     Next i
-                    If UBound(ElLeft) = UBound(ElRight) Then
+                    If ElLeft IsNot Nothing AndAlso UBound(ElLeft) = UBound(ElRight) Then
                         For i = 0 To UBound(ElLeft)
                             If ElStimNum(i) = "_" Then ElStimNum(i) = ""
                             ElDataGrid.Rows.Add(ElLeft(i), ElRight(i), ElStimNum(i), False)
+                            ' An item skipped above keeps an empty row, hidden, so that row i still
+                            ' lines up with item i and sfitcons(i).
+                            ElDataGrid.Rows(i).Visible = ElLeft(i) IsNot Nothing
                         Next i
                     End If
             End Select

@@ -194,11 +194,12 @@ Friend Class frmSelectPlots
 							TTEs = "'bin El Left: " & TStr(El(0)) & ", " & pulsetrainspec & "','bin El Right: " & TStr(El(1)) & ", " & pulsetrainspec & "'" & TTEs
 						End If
 						If CBool(chPlotData.CheckState) Then
-							' Left and right amplitudes go to MATLAB as a two-element cell.
-							s = FWintern.ItemList.Item(i, "Amp Left")
-							AmpRight = FWintern.ItemList.Item(i, "Amp Right")
-							resp = FWintern.ItemList.Item(i, "Response")
-							For k = UBound(sfitcons) + 1 To FWintern.ItemList.ItemCount - 1
+							' Left and right amplitudes go to MATLAB as a two-element cell. The row's
+							' block-0 item comes first, then the repeats that follow it.
+							s = FWintern.ItemList.Item(sfitcons(i).ItemIndex, "Amp Left")
+							AmpRight = FWintern.ItemList.Item(sfitcons(i).ItemIndex, "Amp Right")
+							resp = FWintern.ItemList.Item(sfitcons(i).ItemIndex, "Response")
+							For k = sfitcons(i).ItemIndex + 1 To FWintern.ItemList.ItemCount - 1
 								If Val(FWintern.ItemList.Item(k, "El Left")) = El(0) And Val(FWintern.ItemList.Item(k, "El Right")) = El(1) And CStr(FWintern.ItemList.Item(k, "Pulse Train Prefix") & "_" & FWintern.ItemList.Item(k, "Parameters")) = pulsetrainspec Then
 									s = s & ";" & FWintern.ItemList.Item(k, "Amp Left")
 									AmpRight = AmpRight & ";" & FWintern.ItemList.Item(k, "Amp Right")
@@ -317,6 +318,7 @@ Friend Class frmSelectPlots
                             j = j + 1
                             ReDim Preserve sfitcons(j)
                             Initialize(sfitcons(j))
+                            sfitcons(j).ItemIndex = i
                             sfitcons(j).A(0) = Val(.Item(k, "A L"))
                             sfitcons(j).B(0) = Val(.Item(k, "B L"))
                             sfitcons(j).l0(0) = Val(.Item(k, "L0 L"))
@@ -371,16 +373,19 @@ Friend Class frmSelectPlots
                             End If
                         End If
                     Loop
-                    If UBound(skT) = UBound(pul) Then
+                    If skT IsNot Nothing AndAlso UBound(skT) = UBound(pul) Then
                         For j = 0 To UBound(skT)
+                            ' Items that are not binaural block-0 items left empty entries. They get
+                            ' no row, so that grid row k lines up with sfitcons(k).
+                            If skT(j) Is Nothing Then Continue For
                             If tra(j) = "_" Then'monaural pulses
                                 tra(j) = "" 'used as bool
                             End If
-                            ElDataGrid.Rows.Add(New Object() {skT(j), pul(j), tra(j), False, False, False})
+                            k = ElDataGrid.Rows.Add(New Object() {skT(j), pul(j), tra(j), False, False, False})
                             ' Rows without monaural data lock that box against both the user and
                             ' Select All.
-                            If bmonL(j) = False Then ElDataGrid.Item("monL", j).ReadOnly = True
-                            If bmonR(j) = False Then ElDataGrid.Item("monR", j).ReadOnly = True
+                            If bmonL(j) = False Then ElDataGrid.Item("monL", k).ReadOnly = True
+                            If bmonR(j) = False Then ElDataGrid.Item("monR", k).ReadOnly = True
                         Next
                     End If
             End Select
@@ -392,5 +397,7 @@ Friend Class frmSelectPlots
 		Dim A() As Double
 		Dim B() As Double
 		Dim l0() As Double
+		''' <summary>The row's block-0 item, set in the binaural type only.</summary>
+		Dim ItemIndex As Integer
 	End Structure
 End Class

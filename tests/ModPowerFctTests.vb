@@ -18,7 +18,7 @@ Public Class ModPowerFctTests
     <Fact>
     Public Sub LoadFitsBothSidesOfEachBinauralCondition()
         Dim Dialog As frmModPowerFct = OpenDialog("loudsca2d.ini")
-        Assert.Equal(2, Dialog.ElDataGrid.RowCount)
+        Assert.Equal(2, Dialog.ElDataGrid.Rows.GetRowCount(DataGridViewElementStates.Visible))
         Assert.Contains("results = FitAdaptModPowerFct([40;30;20;10], [35;25;15;5]);", Engine.ToString())
         Assert.Contains("results = FitAdaptModPowerFct([42;32;22;12], [35;25;15;5]);", Engine.ToString())
         Assert.Equal(4, Split(Engine.ToString(), "FitAdaptModPowerFct").Length - 1)

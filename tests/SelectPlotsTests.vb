@@ -29,9 +29,11 @@ Public Class SelectPlotsTests
         Dialog.cmdPlot.PerformClick()
         Assert.Equal(">> PlotFitBin(stimPar, {'bin El Left: 3, PT_b1','bin El Right: 4, PT_b1','mon El Left: 3'}, [104;96], [204;196], [1;1], [-5;-7], {[], []}, [], [;0], [;1], [;-15]);", Engine.ToString().Trim())
 
+        Dialog.ElDataGrid.Item("SelectPlot", 1).Value = True
         Dialog.chPlotData.CheckState = CheckState.Checked
         Dialog.cmdPlot.PerformClick()
         Assert.Contains("{[110;130;150;170], [120;140;160;180]}, [5;15;25;35], [;0]", Engine.ToString())
+        Assert.Contains("{'bin El Left: 6','bin El Right: 8'}, [110;104], [210;204], [1;1], [-7;-2], {[115;135;155;175], [100;120;140;160]}, [8;18;28;38], [], [], []);", Engine.ToString())
     End Sub
 
     <Fact>
@@ -46,7 +48,7 @@ Public Class SelectPlotsTests
     End Sub
 
     <Fact>
-    Public Sub EitherDialogHasNoFitDataBeforeBlockThreeUnlessTypeTwo()
+    Public Sub EitherDialogHasNoFitDataBeforeBlockThreeUnlessTypeTwoNorRowsWithoutBinauralItems()
         For Each Button As Button In {Main().cmdModPowerFct, Main().cmdSelectPlots}
             Start("loudsca.ini")
             FWintern.ItemList.ItemCount = 9
@@ -56,6 +58,10 @@ Public Class SelectPlotsTests
 
             INISettings.glExpType = ExpTypes.ltLoudVSgap
             Assert.Equal(3, CType(Open(Of Form)(Button).Controls("ElDataGrid"), DataGridView).RowCount)
+
+            Start("loudsca.ini")
+            INISettings.glExpType = ExpTypes.ltLoudSca2D
+            Assert.Equal(0, CType(Open(Of Form)(Button).Controls("ElDataGrid"), DataGridView).RowCount)
         Next
     End Sub
 

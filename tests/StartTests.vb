@@ -7,8 +7,8 @@ Public Class StartTests
         Assert.Equal(196.0, INISettings.gfreqParR(3).sMCL)
         With FWintern.ItemList
             Assert.Equal(16, .ItemCount)
-            Assert.Equal("6", .Item(1, "El Left"))
-            Assert.Equal("36", .Item(15, 9))
+            Assert.Equal("6", .Item(3, "El Left"))
+            Assert.Equal("38", .Item(15, 9))
         End With
         Assert.Same(Main(), FWintern.ItemList.FindForm())
     End Sub
