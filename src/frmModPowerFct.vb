@@ -65,10 +65,10 @@ Friend Class frmModPowerFct
 
         With FWintern.ItemList
             ' Types 0 and 1 need the last item to be in block 3 or later. Type 2 is not checked.
-            If (VB.Val(.Item(.ItemCount - 1, "Block")) < 3) And ((INISettings.glExpType = 0) Or (INISettings.glExpType = 1)) Then GoTo Err2
+            If (VB.Val(.Item(.ItemCount - 1, "Block")) < 3) And ((INISettings.glExpType = ExpTypes.ltLoudSca) Or (INISettings.glExpType = ExpTypes.ltLoudSca2D)) Then GoTo Err2
 
             Select Case INISettings.glExpType
-                Case 0, 2
+                Case ExpTypes.ltLoudSca, ExpTypes.ltLoudVSgap
                     FilterIndex = 1
                     ' Items 0 to Anz-1 are treated as the distinct conditions. Items from Anz
                     ' onward are repeats, matched by both electrodes and the prefix_parameters
@@ -152,7 +152,7 @@ Friend Class frmModPowerFct
                         Next i
                     End If
 
-                Case 1
+                Case ExpTypes.ltLoudSca2D
                     Dim bFitPar(), bFitBin() As Boolean
                     FilterIndex = 1
                     sErr = ExpSuite.Events.OnFindBegin(FilterIndex, Anz)
@@ -274,7 +274,7 @@ Err1:
             .Text = "Summarized results"
             With .ResultList
                 Select Case INISettings.glExpType
-                    Case 2, 0
+                    Case ExpTypes.ltLoudVSgap, ExpTypes.ltLoudSca
                         .AddCol("Index", clsItemList.ItemListFlags.ifString, "", 0, 0)
                         .AddCol("El Left", clsItemList.ItemListFlags.ifString, "", 0, 0)
                         .AddCol("El Right", clsItemList.ItemListFlags.ifString, "", 0, 0)
@@ -285,7 +285,7 @@ Err1:
                         .AddCol("Fit I_THR", clsItemList.ItemListFlags.ifString, "", 0, 0)
                         .AddCol("Fit L_THR", clsItemList.ItemListFlags.ifString, "", 0, 0)
                         .AddCol("Pulse Train Spec", clsItemList.ItemListFlags.ifString, "", 0, 0)
-                    Case 1
+                    Case ExpTypes.ltLoudSca2D
                         .AddCol("Index", clsItemList.ItemListFlags.ifString, "", 0, 0)
                         .AddCol("El Left", clsItemList.ItemListFlags.ifString, "", 0, 0)
                         .AddCol("El Right", clsItemList.ItemListFlags.ifString, "", 0, 0)
@@ -309,7 +309,7 @@ Err1:
         '
         LastRow = -1
         Select Case INISettings.glExpType
-            Case 2, 0
+            Case ExpTypes.ltLoudVSgap, ExpTypes.ltLoudSca
                 For i = 0 To ElDataGrid.RowCount - 1
                     If ElDataGrid.Item("SelectToFit", i).Value Then
                         El(0) = VB.Val(ElDataGrid.Item("ElLeft", i).Value)
@@ -406,7 +406,7 @@ Err1:
                 sErr = STIM.Matlab(sCmd)
                 If Len(sErr) Then GoTo Err
 
-            Case 1
+            Case ExpTypes.ltLoudSca2D
                 For i = 0 To ElDataGrid.RowCount - 1
                     If ElDataGrid.Item("SelectToFit", i).Value Then
                         El(0) = VB.Val(ElDataGrid.Item("ElLeft", i).Value)

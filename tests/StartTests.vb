@@ -2,7 +2,7 @@ Public Class StartTests
     <Fact>
     Public Sub StartLoadsSettingsAndItemList()
         Start("loudsca2d.ini")
-        Assert.Equal(1, INISettings.glExpType)
+        Assert.Equal(ExpTypes.ltLoudSca2D, CType(INISettings.glExpType, ExpTypes))
         Assert.Equal(104.0, INISettings.gfreqParL(2).sTHR)
         Assert.Equal(196.0, INISettings.gfreqParR(3).sMCL)
         With FWintern.ItemList
