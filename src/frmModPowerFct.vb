@@ -242,7 +242,7 @@ Err1:
         Dim i, j As Integer
         Dim El(1), k, N, M1, M2 As Integer
         Dim MatRes(,) As Double, MatErr() As Double, sErr As String
-        Dim SumPrefix, SumMessung, SumPrefix1, SumFit, sA, sB, sITHR, sLTHR, sCmd As String
+        Dim SumTHR, SumMessung, SumTitles, SumFit, sA, sB, sITHR, sLTHR, sCmd As String
         Dim sMCL2, sMCL1, sTHR2, sTHR1, ELInfo, Pfx, RessourceFile As String, id As Integer
         Dim FilterIndex As Integer
         Dim IT As Integer, LastRow As Integer
@@ -254,9 +254,9 @@ Err1:
         RessourceFile = ""
         Pfx = ""
         SumFit = ""
-        SumPrefix1 = ""
-        Dim sbla As String = ""
-        SumPrefix = ""
+        SumTitles = ""
+        Dim SumMCL As String = ""
+        SumTHR = ""
         sA = ""
         sB = ""
         sITHR = ""
@@ -330,12 +330,11 @@ Err1:
                         ' there is no left electrode, otherwise 0.
                         If El(0) = 0 Then
                             j = 1
-                            SumPrefix1 = SumPrefix1 & ",'El Right: " & TStr(El(1))
+                            SumTitles = SumTitles & ",'El Right: " & TStr(El(1))
                             ' Electrodes are 1-based and gfreqParL/gfreqParR are 0-based.
-                            ' SumPrefix collects THR values and sbla collects MCL values, one per
-                            ' selected row.
-                            SumPrefix = SumPrefix & ";" & gfreqParR(El(1) - 1).sTHR
-                            sbla = sbla & ";" & gfreqParR(El(1) - 1).sMCL
+                            ' SumTHR and SumMCL get one value per selected row.
+                            SumTHR = SumTHR & ";" & gfreqParR(El(1) - 1).sTHR
+                            SumMCL = SumMCL & ";" & gfreqParR(El(1) - 1).sMCL
                             sA = sA & ";" & TStr(sfitcons(i).A(1))
                             sB = sB & ";" & TStr(sfitcons(i).B(1))
                             sITHR = sITHR & ";" & TStr(sfitcons(i).ITHR(1))
@@ -351,9 +350,9 @@ Err1:
                             End With
                         Else
                             j = 0
-                            SumPrefix1 = SumPrefix1 & ",'El Left: " & TStr(El(0))
-                            SumPrefix = SumPrefix & ";" & gfreqParL(El(0) - 1).sTHR
-                            sbla = sbla & ";" & gfreqParL(El(0) - 1).sMCL
+                            SumTitles = SumTitles & ",'El Left: " & TStr(El(0))
+                            SumTHR = SumTHR & ";" & gfreqParL(El(0) - 1).sTHR
+                            SumMCL = SumMCL & ";" & gfreqParL(El(0) - 1).sMCL
                             sA = sA & ";" & TStr(sfitcons(i).A(0))
                             sB = sB & ";" & TStr(sfitcons(i).B(0))
                             sITHR = sITHR & ";" & TStr(sfitcons(i).ITHR(0))
@@ -372,9 +371,9 @@ Err1:
                             ' Restores the "_" key so the match below also finds items with empty
                             ' prefix and parameters.
                             Pfx = "_"
-                            SumPrefix1 = SumPrefix1 & "'"
+                            SumTitles = SumTitles & "'"
                         Else
-                            SumPrefix1 = SumPrefix1 & ", " & Pfx & "'"
+                            SumTitles = SumTitles & ", " & Pfx & "'"
                         End If
 
                         ' Each selected row adds one "[...]" entry to both cell arrays, empty when
@@ -402,7 +401,7 @@ Err1:
                     End If
                 Next i
                 ' For types 0 and 2, all selected rows go into a single plot call.
-                sCmd = "PlotFitModPowerFct(stimPar, {" & SumPrefix1 & "}, [" & SumPrefix & "], [" & sbla & "], [" & sA & "], [" & sB & "], [" & sITHR & "], [" & sLTHR & "], {" & SumMessung & "}, {" & SumFit & "});"
+                sCmd = "PlotFitModPowerFct(stimPar, {" & SumTitles & "}, [" & SumTHR & "], [" & SumMCL & "], [" & sA & "], [" & sB & "], [" & sITHR & "], [" & sLTHR & "], {" & SumMessung & "}, {" & SumFit & "});"
                 sErr = STIM.Matlab(sCmd)
                 If Len(sErr) Then GoTo Err
 
@@ -423,10 +422,10 @@ Err1:
                         End With
 
                         ' MCL collected until now -> generate fit values (including model variables)
-                        SumPrefix = gfreqParL(El(0) - 1).sTHR & ";" & gfreqParR(El(1) - 1).sTHR
+                        SumTHR = gfreqParL(El(0) - 1).sTHR & ";" & gfreqParR(El(1) - 1).sTHR
                         ' For type 1 these strings are reassigned, not appended, and one plot call
                         ' is sent per selected row.
-                        sbla = gfreqParL(El(0) - 1).sMCL & ";" & gfreqParR(El(1) - 1).sMCL
+                        SumMCL = gfreqParL(El(0) - 1).sMCL & ";" & gfreqParR(El(1) - 1).sMCL
                         sA = "" & TStr(sfitcons(i).A(0)) & ";" & TStr(sfitcons(i).A(1))
                         sB = "" & TStr(sfitcons(i).B(0)) & ";" & TStr(sfitcons(i).B(1))
                         sITHR = "" & TStr(sfitcons(i).ITHR(0)) & ";" & TStr(sfitcons(i).ITHR(1))
@@ -448,9 +447,9 @@ Err1:
 
                         If Pfx = "" Then
                             Pfx = "_"
-                            SumPrefix1 = "'bin El Left: " & TStr(El(0)) & "','bin El Right: " & TStr(El(1)) & "'"
+                            SumTitles = "'bin El Left: " & TStr(El(0)) & "','bin El Right: " & TStr(El(1)) & "'"
                         Else
-                            SumPrefix1 = "'bin El Left: " & TStr(El(0)) & ", " & Pfx & "','bin El Right: " & TStr(El(1)) & ", " & Pfx & "'"
+                            SumTitles = "'bin El Left: " & TStr(El(0)) & ", " & Pfx & "','bin El Right: " & TStr(El(1)) & ", " & Pfx & "'"
                         End If
 
                         If chPlotData.CheckState Then
@@ -476,7 +475,7 @@ Err1:
                             SumFit = ""
                         End If
 
-                        sCmd = "PlotFitModPowerFctBin(stimPar, {" & SumPrefix1 & "}, [" & SumPrefix & "], [" & sbla & "], [" & sA & "], [" & sB & "], [" & sITHR & "], [" & sLTHR & "], {[" & Amp1 & "], [" & Amp2 & "]}, [" & SumFit & "]);"
+                        sCmd = "PlotFitModPowerFctBin(stimPar, {" & SumTitles & "}, [" & SumTHR & "], [" & SumMCL & "], [" & sA & "], [" & sB & "], [" & sITHR & "], [" & sLTHR & "], {[" & Amp1 & "], [" & Amp2 & "]}, [" & SumFit & "]);"
                         sErr = STIM.Matlab(sCmd)
                         If Len(sErr) Then GoTo Err
 
