@@ -63,8 +63,8 @@ Friend Class frmSelectPlots
 		Dim El(1) As Integer
 		Dim j As Integer
 		Dim k As Integer
-		Dim s As String = ""
-		Dim Amp As String
+		Dim Amps As String = ""
+		Dim sErr As String
 		Dim AmpRight As String = ""
 		Dim resp As String
 		Dim fitA As String
@@ -78,17 +78,17 @@ Friend Class frmSelectPlots
 		Dim THRs As String
 		Dim MCLs As String
 		
-		Dim TTEs As String
+		Dim Titles As String
 		
         resp = ""  'to avoid warning
 		fitA = ""
 		fitB = ""
 		L0s = ""
-		TTEs = ""
+		Titles = ""
 		THRs = ""
 		MCLs = ""
 		pulsetrainspec = ""
-		Amp = ""
+		sErr = ""
 		
 		' The strings below are MATLAB syntax: ';' separates vector entries, braces hold cell
 		' lists.
@@ -104,12 +104,12 @@ Friend Class frmSelectPlots
 						' the electrode number minus one: electrode 1 is index 0.
 						If El(0) = 0 Then 
 							j = 1
-							TTEs = TTEs & ",'El Right: " & TStr(El(1))
+							Titles = Titles & ",'El Right: " & TStr(El(1))
 							THRs = THRs & ";" & CStr(INISettings.gfreqParR(El(1) - 1).sTHR)
 							MCLs = MCLs & ";" & CStr(INISettings.gfreqParR(El(1) - 1).sMCL)
 						Else
 							j = 0
-							TTEs = TTEs & ",'El Left: " & TStr(El(0))
+							Titles = Titles & ",'El Left: " & TStr(El(0))
 							THRs = THRs & ";" & TStr(INISettings.gfreqParL(El(0) - 1).sTHR)
 							MCLs = MCLs & ";" & TStr(INISettings.gfreqParL(El(0) - 1).sMCL)
 						End If
@@ -120,27 +120,27 @@ Friend Class frmSelectPlots
 						' omits the spec.
 						If pulsetrainspec = "" Then 
 							pulsetrainspec = "_"
-							TTEs = TTEs & "'"
+							Titles = Titles & "'"
 						Else
-							TTEs = TTEs & ", " & pulsetrainspec & "'"
+							Titles = Titles & ", " & pulsetrainspec & "'"
 						End If
 						' Every selected row adds one cell entry, "[]" when data are not plotted,
 						' so the data and response cells keep the same count as titles and fits.
 						If CBool(chPlotData.CheckState) Then
-							s = s & "[" & FWintern.ItemList.Item(i, 5 + j)
+							Amps = Amps & "[" & FWintern.ItemList.Item(i, 5 + j)
 							resp = resp & "[" & FWintern.ItemList.Item(i, "Response")
 							For k = UBound(sfitcons) + 1 To FWintern.ItemList.ItemCount - 1
 								' Only repeats with the same electrode pair and pulse train key
 								' join this row's data.
 								If Val(FWintern.ItemList.Item(k, "El Left")) = El(0) And Val(FWintern.ItemList.Item(k, "El Right")) = El(1) And CStr(FWintern.ItemList.Item(k, "Pulse Train Prefix") & "_" & FWintern.ItemList.Item(k, "Parameters")) = pulsetrainspec Then
-									s = s & ";" & FWintern.ItemList.Item(k, 5 + j)
+									Amps = Amps & ";" & FWintern.ItemList.Item(k, 5 + j)
 									resp = resp & ";" & FWintern.ItemList.Item(k, "Response")
 								End If
 							Next k
-							s = s & "] "
+							Amps = Amps & "] "
 							resp = resp & "] "
 						Else
-							s = s & "[] "
+							Amps = Amps & "[] "
 							resp = resp & "[] "
 						End If
 					End If
@@ -148,9 +148,9 @@ Friend Class frmSelectPlots
 				
 				' One combined PlotFit call for all selected rows. Any text returned is an error
 				' message; it is shown and the handler ends.
-				Amp = STIM.Matlab("PlotFit(stimPar, {" & TTEs & "}, [" & THRs & "], [" & MCLs & "], [" & fitA & "], [" & fitB & "], {" & s & "}, {" & resp & "});")
-				If Len(Amp) <> 0 Then
-					MsgBox("cmdPlot:" & Amp, MsgBoxStyle.OkOnly)
+				sErr = STIM.Matlab("PlotFit(stimPar, {" & Titles & "}, [" & THRs & "], [" & MCLs & "], [" & fitA & "], [" & fitB & "], {" & Amps & "}, {" & resp & "});")
+				If Len(sErr) <> 0 Then
+					MsgBox("cmdPlot:" & sErr, MsgBoxStyle.OkOnly)
 					Exit Sub
 				End If
 			' One PlotFitBin call per selected row, so an error stops the remaining rows.
@@ -168,7 +168,7 @@ Friend Class frmSelectPlots
 						fitB = "" & TStr(sfitcons(i).B(0)) & ";" & TStr(sfitcons(i).B(1))
 						L0s = "" & TStr(sfitcons(i).l0(0)) & ";" & TStr(sfitcons(i).l0(1))
 						M = ""
-						TTEs = ""
+						Titles = ""
 						fitAmon = ""
 						fitBmon = ""
 						
@@ -177,43 +177,43 @@ Friend Class frmSelectPlots
 						' which follow the two binaural titles.
 						If CBool(ElDataGrid.Item("monL", i).Value) Then
 							M = M & ";" & TStr(0)
-							TTEs = TTEs & ",'mon El Left: " & TStr(El(0)) & "'"
+							Titles = Titles & ",'mon El Left: " & TStr(El(0)) & "'"
 							fitAmon = fitAmon & ";" & TStr(sfitcons(i).A(2))
 							fitBmon = fitBmon & ";" & TStr(sfitcons(i).B(2))
 						End If
 						If CBool(ElDataGrid.Item("monR", i).Value) Then
 							M = M & ";" & TStr(1)
-							TTEs = TTEs & ",'mon El Right: " & TStr(El(1)) & "'"
+							Titles = Titles & ",'mon El Right: " & TStr(El(1)) & "'"
 							fitAmon = fitAmon & ";" & TStr(sfitcons(i).A(3))
 							fitBmon = fitBmon & ";" & TStr(sfitcons(i).B(3))
 						End If
 						If pulsetrainspec = "" Then 
 							pulsetrainspec = "_"
-							TTEs = "'bin El Left: " & TStr(El(0)) & "','bin El Right: " & TStr(El(1)) & "'" & TTEs
+							Titles = "'bin El Left: " & TStr(El(0)) & "','bin El Right: " & TStr(El(1)) & "'" & Titles
 						Else
-							TTEs = "'bin El Left: " & TStr(El(0)) & ", " & pulsetrainspec & "','bin El Right: " & TStr(El(1)) & ", " & pulsetrainspec & "'" & TTEs
+							Titles = "'bin El Left: " & TStr(El(0)) & ", " & pulsetrainspec & "','bin El Right: " & TStr(El(1)) & ", " & pulsetrainspec & "'" & Titles
 						End If
 						If CBool(chPlotData.CheckState) Then
 							' Left and right amplitudes go to MATLAB as a two-element cell. The row's
 							' block-0 item comes first, then the repeats that follow it.
-							s = FWintern.ItemList.Item(sfitcons(i).ItemIndex, "Amp Left")
+							Amps = FWintern.ItemList.Item(sfitcons(i).ItemIndex, "Amp Left")
 							AmpRight = FWintern.ItemList.Item(sfitcons(i).ItemIndex, "Amp Right")
 							resp = FWintern.ItemList.Item(sfitcons(i).ItemIndex, "Response")
 							For k = sfitcons(i).ItemIndex + 1 To FWintern.ItemList.ItemCount - 1
 								If Val(FWintern.ItemList.Item(k, "El Left")) = El(0) And Val(FWintern.ItemList.Item(k, "El Right")) = El(1) And CStr(FWintern.ItemList.Item(k, "Pulse Train Prefix") & "_" & FWintern.ItemList.Item(k, "Parameters")) = pulsetrainspec Then
-									s = s & ";" & FWintern.ItemList.Item(k, "Amp Left")
+									Amps = Amps & ";" & FWintern.ItemList.Item(k, "Amp Left")
 									AmpRight = AmpRight & ";" & FWintern.ItemList.Item(k, "Amp Right")
 									resp = resp & ";" & FWintern.ItemList.Item(k, "Response")
 								End If
 							Next k
 						Else
-							s = ""
+							Amps = ""
 							AmpRight = ""
 							resp = ""
 						End If
-						Amp = STIM.Matlab("PlotFitBin(stimPar, {" & TTEs & "}, [" & THRs & "], [" & MCLs & "], [" & fitA & "], [" & fitB & "], {[" & s & "], [" & AmpRight & "]}, [" & resp & "], [" & M & "], [" & fitAmon & "], [" & fitBmon & "]);")
-						If Len(Amp) <> 0 Then
-							MsgBox("cmdPlot:" & Amp, MsgBoxStyle.OkOnly)
+						sErr = STIM.Matlab("PlotFitBin(stimPar, {" & Titles & "}, [" & THRs & "], [" & MCLs & "], [" & fitA & "], [" & fitB & "], {[" & Amps & "], [" & AmpRight & "]}, [" & resp & "], [" & M & "], [" & fitAmon & "], [" & fitBmon & "]);")
+						If Len(sErr) <> 0 Then
+							MsgBox("cmdPlot:" & sErr, MsgBoxStyle.OkOnly)
 							Exit Sub
 						End If
 					End If
@@ -233,9 +233,9 @@ Friend Class frmSelectPlots
         Dim i As Integer
         Dim j As Integer
         Dim k As Integer
-        Dim skT() As String = Nothing
-        Dim pul() As String = Nothing
-        Dim tra() As String = Nothing
+        Dim ElLeft() As String = Nothing
+        Dim ElRight() As String = Nothing
+        Dim ElStimNum() As String = Nothing
         Dim bmonL() As Boolean
         Dim bmonR() As Boolean
         Dim bmon As Boolean
@@ -255,17 +255,17 @@ Friend Class frmSelectPlots
                     i = 0
                     iblock = Val(.Item(i, "Block"))
                     Do
-                        ReDim Preserve skT(i), pul(i), tra(i)
-                        skT(i) = .Item(i, "El Left")
-                        pul(i) = .Item(i, "El Right")
-                        tra(i) = .Item(i, "Pulse Train Prefix") & "_" & .Item(i, "Parameters")
+                        ReDim Preserve ElLeft(i), ElRight(i), ElStimNum(i)
+                        ElLeft(i) = .Item(i, "El Left")
+                        ElRight(i) = .Item(i, "El Right")
+                        ElStimNum(i) = .Item(i, "Pulse Train Prefix") & "_" & .Item(i, "Parameters")
                         j = .ItemCount
                         ' Searching backwards from the end takes the most recent fit for this pair
                         ' and pulse train. The search stops at item i at the latest, because that
                         ' item matches itself.
                         Do 'find most recent data ...
                             j = j - 1
-                        Loop Until skT(i) = .Item(j, "El Left") And pul(i) = .Item(j, "El Right") And tra(i) = .Item(j, "Pulse Train Prefix") & "_" & .Item(j, "Parameters") Or j < 0
+                        Loop Until ElLeft(i) = .Item(j, "El Left") And ElRight(i) = .Item(j, "El Right") And ElStimNum(i) = .Item(j, "Pulse Train Prefix") & "_" & .Item(j, "Parameters") Or j < 0
                         ReDim Preserve sfitcons(i)
                         Initialize(sfitcons(i))
                         sfitcons(i).A(0) = Val(.Item(j, "Fit A"))
@@ -274,16 +274,16 @@ Friend Class frmSelectPlots
                         i = i + 1
                         If i < .ItemCount Then iblock = CShort(.Item(i, "Block"))
                     Loop Until iblock > 0 Or i > .ItemCount - 1
-                    If UBound(skT) = UBound(pul) Then
-                        For j = 0 To UBound(skT)
+                    If UBound(ElLeft) = UBound(ElRight) Then
+                        For j = 0 To UBound(ElLeft)
                             ' "_" means an empty prefix and parameters; it is shown as a blank
                             ' cell.
-                            If tra(j) = "_" Then'monaural pulses
-                                tra(j) = "" 'used as bool
+                            If ElStimNum(j) = "_" Then'monaural pulses
+                                ElStimNum(j) = "" 'used as bool
                             End If
                             ' Rows are added in the order of sfitcons, so grid row j uses
                             ' sfitcons(j).
-                            ElDataGrid.Rows.Add(New Object() {skT(j), pul(j), tra(j), False})
+                            ElDataGrid.Rows.Add(New Object() {ElLeft(j), ElRight(j), ElStimNum(j), False})
                         Next
                     End If
                 ' Only binaural block-0 items (both electrodes non-zero) become rows. The helper
@@ -296,10 +296,10 @@ Friend Class frmSelectPlots
                         Do
                             i = i + 1
                             If Not (CInt(Val(.Item(i, "El Left"))) = 0 Or CInt(Val(.Item(i, "El Right"))) = 0) And CDbl(.Item(i, "Block")) = 0 Then
-                                ReDim Preserve skT(i), pul(i), tra(i), bmonL(i), bmonR(i)
-                                skT(i) = .Item(i, "El Left")
-                                pul(i) = .Item(i, "El Right")
-                                tra(i) = .Item(i, "Pulse Train Prefix") & "_" & .Item(i, "Parameters")
+                                ReDim Preserve ElLeft(i), ElRight(i), ElStimNum(i), bmonL(i), bmonR(i)
+                                ElLeft(i) = .Item(i, "El Left")
+                                ElRight(i) = .Item(i, "El Right")
+                                ElStimNum(i) = .Item(i, "Pulse Train Prefix") & "_" & .Item(i, "Parameters")
                                 bmonL(i) = False
                                 bmonR(i) = False
                                 bmon = True
@@ -313,7 +313,7 @@ Friend Class frmSelectPlots
                             k = .ItemCount
                             Do 'find most recent data ...
                                 k = k - 1
-                            Loop Until skT(i) = .Item(k, "El Left") And pul(i) = .Item(k, "El Right") And tra(i) = .Item(k, "Pulse Train Prefix") & "_" & .Item(k, "Parameters") Or k < 0
+                            Loop Until ElLeft(i) = .Item(k, "El Left") And ElRight(i) = .Item(k, "El Right") And ElStimNum(i) = .Item(k, "Pulse Train Prefix") & "_" & .Item(k, "Parameters") Or k < 0
                             '... and fill into fitcons
                             j = j + 1
                             ReDim Preserve sfitcons(j)
@@ -333,7 +333,7 @@ Friend Class frmSelectPlots
                             Do
                                 k = k + 1
                                 If CDbl(.Item(k, "Block")) > 1 Then Exit Do
-                            Loop Until skT(i) = .Item(k, "El Left") And CInt(Val(.Item(k, "El Right"))) = 0 And tra(i) = .Item(k, "Pulse Train Prefix") & "_" & .Item(k, "Parameters")
+                            Loop Until ElLeft(i) = .Item(k, "El Left") And CInt(Val(.Item(k, "El Right"))) = 0 And ElStimNum(i) = .Item(k, "Pulse Train Prefix") & "_" & .Item(k, "Parameters")
                             If CDbl(.Item(k, "Block")) = 0 Then
                                 ElDataGrid.Columns.Item("monL").Visible = True
                                 bmonL(i) = True
@@ -345,7 +345,7 @@ Friend Class frmSelectPlots
                                         Me.Close()
                                         Exit Sub
                                     End If
-                                Loop Until skT(i) = .Item(k, "El Left") And CInt(Val(.Item(k, "El Right"))) = 0 And tra(i) = .Item(k, "Pulse Train Prefix") & "_" & .Item(k, "Parameters")
+                                Loop Until ElLeft(i) = .Item(k, "El Left") And CInt(Val(.Item(k, "El Right"))) = 0 And ElStimNum(i) = .Item(k, "Pulse Train Prefix") & "_" & .Item(k, "Parameters")
                                 sfitcons(j).A(2) = Val(.Item(k, "A L"))
                                 sfitcons(j).B(2) = Val(.Item(k, "B L"))
                             End If
@@ -355,7 +355,7 @@ Friend Class frmSelectPlots
                             Do
                                 k = k + 1
                                 If CDbl(.Item(k, "Block")) > 1 Then Exit Do
-                            Loop Until pul(i) = .Item(k, "El Right") And CInt(Val(.Item(k, "El Left"))) = 0 And tra(i) = .Item(k, "Pulse Train Prefix") & "_" & .Item(k, "Parameters")
+                            Loop Until ElRight(i) = .Item(k, "El Right") And CInt(Val(.Item(k, "El Left"))) = 0 And ElStimNum(i) = .Item(k, "Pulse Train Prefix") & "_" & .Item(k, "Parameters")
                             If CDbl(.Item(k, "Block")) = 0 Then
                                 ElDataGrid.Columns.Item("monR").Visible = True
                                 bmonR(i) = True
@@ -367,21 +367,21 @@ Friend Class frmSelectPlots
                                         Me.Close()
                                         Exit Sub
                                     End If
-                                Loop Until pul(i) = .Item(k, "El Right") And CInt(Val(.Item(k, "El Left"))) = 0 And tra(i) = .Item(k, "Pulse Train Prefix") & "_" & .Item(k, "Parameters")
+                                Loop Until ElRight(i) = .Item(k, "El Right") And CInt(Val(.Item(k, "El Left"))) = 0 And ElStimNum(i) = .Item(k, "Pulse Train Prefix") & "_" & .Item(k, "Parameters")
                                 sfitcons(j).A(3) = Val(.Item(k, "A R"))
                                 sfitcons(j).B(3) = Val(.Item(k, "B R"))
                             End If
                         End If
                     Loop
-                    If skT IsNot Nothing AndAlso UBound(skT) = UBound(pul) Then
-                        For j = 0 To UBound(skT)
+                    If ElLeft IsNot Nothing AndAlso UBound(ElLeft) = UBound(ElRight) Then
+                        For j = 0 To UBound(ElLeft)
                             ' Items that are not binaural block-0 items left empty entries. They get
                             ' no row, so that grid row k lines up with sfitcons(k).
-                            If skT(j) Is Nothing Then Continue For
-                            If tra(j) = "_" Then'monaural pulses
-                                tra(j) = "" 'used as bool
+                            If ElLeft(j) Is Nothing Then Continue For
+                            If ElStimNum(j) = "_" Then'monaural pulses
+                                ElStimNum(j) = "" 'used as bool
                             End If
-                            k = ElDataGrid.Rows.Add(New Object() {skT(j), pul(j), tra(j), False, False, False})
+                            k = ElDataGrid.Rows.Add(New Object() {ElLeft(j), ElRight(j), ElStimNum(j), False, False, False})
                             ' Rows without monaural data lock that box against both the user and
                             ' Select All.
                             If bmonL(j) = False Then ElDataGrid.Item("monL", k).ReadOnly = True
