@@ -426,10 +426,10 @@ Err1:
                         ' For type 1 these strings are reassigned, not appended, and one plot call
                         ' is sent per selected row.
                         SumMCL = gfreqParL(El(0) - 1).sMCL & ";" & gfreqParR(El(1) - 1).sMCL
-                        sA = "" & TStr(sfitcons(i).A(0)) & ";" & TStr(sfitcons(i).A(1))
-                        sB = "" & TStr(sfitcons(i).B(0)) & ";" & TStr(sfitcons(i).B(1))
-                        sITHR = "" & TStr(sfitcons(i).ITHR(0)) & ";" & TStr(sfitcons(i).ITHR(1))
-                        sLTHR = "" & TStr(sfitcons(i).LTHR(0)) & ";" & TStr(sfitcons(i).LTHR(1))
+                        sA = TStr(sfitcons(i).A(0)) & ";" & TStr(sfitcons(i).A(1))
+                        sB = TStr(sfitcons(i).B(0)) & ";" & TStr(sfitcons(i).B(1))
+                        sITHR = TStr(sfitcons(i).ITHR(0)) & ";" & TStr(sfitcons(i).ITHR(1))
+                        sLTHR = TStr(sfitcons(i).LTHR(0)) & ";" & TStr(sfitcons(i).LTHR(1))
                         With frmRes.ResultList
                             ' Column numbers 4 to 13 follow the type 1 AddCol order: left A, B,
                             ' L0, then right A, B, L0, then the ITHR/LTHR pairs.

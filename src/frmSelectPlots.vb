@@ -132,7 +132,7 @@ Friend Class frmSelectPlots
 							For k = UBound(sfitcons) + 1 To FWintern.ItemList.ItemCount - 1
 								' Only repeats with the same electrode pair and pulse train key
 								' join this row's data.
-								If Val(FWintern.ItemList.Item(k, "El Left")) = El(0) And Val(FWintern.ItemList.Item(k, "El Right")) = El(1) And CStr(FWintern.ItemList.Item(k, "Pulse Train Prefix") & "_" & FWintern.ItemList.Item(k, "Parameters")) = pulsetrainspec Then
+								If Val(FWintern.ItemList.Item(k, "El Left")) = El(0) And Val(FWintern.ItemList.Item(k, "El Right")) = El(1) And FWintern.ItemList.Item(k, "Pulse Train Prefix") & "_" & FWintern.ItemList.Item(k, "Parameters") = pulsetrainspec Then
 									Amps = Amps & ";" & FWintern.ItemList.Item(k, 5 + j)
 									resp = resp & ";" & FWintern.ItemList.Item(k, "Response")
 								End If
@@ -164,9 +164,9 @@ Friend Class frmSelectPlots
 						' non-zero.
 						THRs = CStr(INISettings.gfreqParL(El(0) - 1).sTHR) & ";" & CStr(INISettings.gfreqParR(El(1) - 1).sTHR)
 						MCLs = CStr(INISettings.gfreqParL(El(0) - 1).sMCL) & ";" & CStr(INISettings.gfreqParR(El(1) - 1).sMCL)
-						fitA = "" & TStr(sfitcons(i).A(0)) & ";" & TStr(sfitcons(i).A(1))
-						fitB = "" & TStr(sfitcons(i).B(0)) & ";" & TStr(sfitcons(i).B(1))
-						L0s = "" & TStr(sfitcons(i).l0(0)) & ";" & TStr(sfitcons(i).l0(1))
+						fitA = TStr(sfitcons(i).A(0)) & ";" & TStr(sfitcons(i).A(1))
+						fitB = TStr(sfitcons(i).B(0)) & ";" & TStr(sfitcons(i).B(1))
+						L0s = TStr(sfitcons(i).l0(0)) & ";" & TStr(sfitcons(i).l0(1))
 						M = ""
 						Titles = ""
 						fitAmon = ""
@@ -200,7 +200,7 @@ Friend Class frmSelectPlots
 							AmpRight = FWintern.ItemList.Item(sfitcons(i).ItemIndex, "Amp Right")
 							resp = FWintern.ItemList.Item(sfitcons(i).ItemIndex, "Response")
 							For k = sfitcons(i).ItemIndex + 1 To FWintern.ItemList.ItemCount - 1
-								If Val(FWintern.ItemList.Item(k, "El Left")) = El(0) And Val(FWintern.ItemList.Item(k, "El Right")) = El(1) And CStr(FWintern.ItemList.Item(k, "Pulse Train Prefix") & "_" & FWintern.ItemList.Item(k, "Parameters")) = pulsetrainspec Then
+								If Val(FWintern.ItemList.Item(k, "El Left")) = El(0) And Val(FWintern.ItemList.Item(k, "El Right")) = El(1) And FWintern.ItemList.Item(k, "Pulse Train Prefix") & "_" & FWintern.ItemList.Item(k, "Parameters") = pulsetrainspec Then
 									Amps = Amps & ";" & FWintern.ItemList.Item(k, "Amp Left")
 									AmpRight = AmpRight & ";" & FWintern.ItemList.Item(k, "Amp Right")
 									resp = resp & ";" & FWintern.ItemList.Item(k, "Response")
