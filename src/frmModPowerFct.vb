@@ -56,10 +56,10 @@ Friend Class frmModPowerFct
     ''' message and closes the form.
     ''' </summary>
     Private Sub frmModPowerFct_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim i, j, Anz, AnzRes, N, M1, M2 As Integer
+        Dim i, j, Anz, M1, M2 As Integer
         Dim FilterIndex As Integer
         Dim ElLeft() As String = Nothing, ElRight() As String = Nothing, ElStimNum() As String, sErr As String
-        Dim ItemStr1 As String, ItemStr2 As String, FitStr1 As String, FitStr2 As String, sCmd As String
+        Dim ItemStr1 As String, FitStr1 As String, sCmd As String
         Dim MatRes(,) As Double, MatErr(,) As Double
         Dim Offset As Integer
 
@@ -153,7 +153,6 @@ Friend Class frmModPowerFct
                     End If
 
                 Case ExpTypes.ltLoudSca2D
-                    Dim bFitPar(), bFitBin() As Boolean
                     FilterIndex = 1
                     sErr = ExpSuite.Events.OnFindBegin(FilterIndex, Anz)
 
@@ -240,18 +239,15 @@ Err1:
     ''' </summary>
     Private Sub cmdShow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdShow.Click
         Dim i, j As Integer
-        Dim El(1), k, N, M1, M2 As Integer
-        Dim MatRes(,) As Double, MatErr() As Double, sErr As String
+        Dim El(1) As Integer
+        Dim sErr As String
         Dim SumTHR, SumMessung, SumTitles, SumFit, sA, sB, sITHR, sLTHR, sCmd As String
-        Dim sMCL2, sMCL1, sTHR2, sTHR1, ELInfo, Pfx, RessourceFile As String, id As Integer
+        Dim Pfx As String
         Dim FilterIndex As Integer
         Dim IT As Integer, LastRow As Integer
-        Dim fs As clsItemList
-        Dim Ctrl As DataGridView
-        Dim Res() As Double, Anz As Integer, Amp1 As String, Amp2 As String
+        Dim Anz As Integer, Amp1 As String, Amp2 As String
         Dim frmRes As New frmResult
 
-        RessourceFile = ""
         Pfx = ""
         SumFit = ""
         SumTitles = ""
@@ -262,7 +258,6 @@ Err1:
         sITHR = ""
         sLTHR = ""
         SumMessung = ""
-        ELInfo = ""
 
 
         FilterIndex = 1
